@@ -14,6 +14,12 @@ Public Class ApplicationPhotoDeleteTests
         Return Site.Sql("SELECT group_concat(Name_EN) FROM (SELECT Name_EN FROM ApplicationPhoto ORDER BY ID)")
     End Function
 
+    ' Posts the delete form with these keys.
+    Private Shared Function PostDelete(ByVal browser As HttpClient, ByVal ParamArray keys() As String) As HttpResponseMessage
+        Dim fields = keys.Select(Function(key) New KeyValuePair(Of String, String)("key_m", key)).Append(New KeyValuePair(Of String, String)("a_delete", "D"))
+        Return browser.PostAsync("ApplicationPhotodelete.aspx", New FormUrlEncodedContent(fields)).Result
+    End Function
+
     <Fact>
     Public Sub ShowsTheSelectedRowsWithTheirKeysAndTheDeleteButton()
         Dim html = Site.NewBrowser().Body("ApplicationPhotodelete.aspx?key_m=1&key_m=3")
@@ -27,11 +33,7 @@ Public Class ApplicationPhotoDeleteTests
 
     <Fact>
     Public Sub PostingTheKeysDeletesExactlyThoseRows()
-        Dim form As New FormUrlEncodedContent({
-            New KeyValuePair(Of String, String)("a_delete", "D"),
-            New KeyValuePair(Of String, String)("key_m", "1"),
-            New KeyValuePair(Of String, String)("key_m", "3")})
-        Dim response = Site.NewBrowser().PostAsync("ApplicationPhotodelete.aspx", form).Result
+        Dim response = PostDelete(Site.NewBrowser(), "1", "3")
         Assert.EndsWith("/Admin/ApplicationPhotolist.aspx", response.RedirectOf())
         Assert.Equal("English2", Names())
     End Sub
@@ -40,10 +42,18 @@ Public Class ApplicationPhotoDeleteTests
     Public Sub AKeyWithNoRowGoesToTheListAndDeletesNothing()
         Dim browser = Site.NewBrowser()
         Assert.EndsWith("/Admin/ApplicationPhotolist.aspx", browser.GetAsync("ApplicationPhotodelete.aspx?key_m=99").Result.RedirectOf())
-        Dim form As New FormUrlEncodedContent({
-            New KeyValuePair(Of String, String)("a_delete", "D"),
-            New KeyValuePair(Of String, String)("key_m", "99")})
-        Assert.EndsWith("/Admin/ApplicationPhotolist.aspx", browser.PostAsync("ApplicationPhotodelete.aspx", form).Result.RedirectOf())
+        Assert.EndsWith("/Admin/ApplicationPhotolist.aspx", PostDelete(browser, "99").RedirectOf())
+        Assert.Equal("English1,English2,English3", Names())
+    End Sub
+
+    <Fact>
+    Public Sub ADatabaseErrorDeletesNoneAndShowsTheMessageAboveTheRows()
+        Site.Sql("CREATE TRIGGER KeepThree BEFORE DELETE ON ApplicationPhoto WHEN OLD.ID = 3 BEGIN SELECT RAISE(ABORT, 'row 3 is kept'); END")
+        Dim response = PostDelete(Site.NewBrowser(), "1", "3")
+        Assert.Equal(HttpStatusCode.OK, response.StatusCode)
+        Dim html = response.Content.ReadAsStringAsync().Result
+        Assert.InRange(html.IndexOf("row 3 is kept"), 0, html.IndexOf("English1"))
+        Assert.Contains("English3", html)
         Assert.Equal("English1,English2,English3", Names())
     End Sub
 End Class

@@ -65,7 +65,7 @@ Public Class SiteFixture
     ' Empties the tables and gives the anonymous user level every permission again, as the
     ' schema does.
     Public Sub Reset()
-        Sql("DELETE FROM ApplicationPhoto; DELETE FROM BookingClientsContacts; DELETE FROM CityDictionary; UPDATE UserLevelPermissions SET Permission = 31")
+        Sql("DROP TRIGGER IF EXISTS KeepThree; DELETE FROM ApplicationPhoto; DELETE FROM BookingClientsContacts; DELETE FROM CityDictionary; UPDATE UserLevelPermissions SET Permission = 31")
     End Sub
 
     ' A browser of its own: its own session cookie, and redirects are not followed.
