@@ -257,7 +257,7 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Public Sub RenderRow()
             For Each fld In Table.Fields
                 If fld.DateField AndAlso IsDate(fld.CurrentValue) Then
-                    fld.ViewValue = CDate(fld.CurrentValue).ToString("yyyy/MM/dd")
+                    fld.ViewValue = CDate(fld.CurrentValue).ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)
                 Else
                     fld.ViewValue = ew_HtmlEncode(fld.CurrentValue)
                 End If

@@ -22,6 +22,8 @@ Public Class SiteFixture
         info.EnvironmentVariables("PORT") = port.ToString()
         info.EnvironmentVariables("FCGI_PORT") = FreePort().ToString()
         info.EnvironmentVariables("APP_DATA") = DataDir
+        ' A locale whose date separator is a dot: the pages' dates must not follow it.
+        info.EnvironmentVariables("LC_ALL") = "de_DE.UTF-8"
         Server = Process.Start(info)
         Using client As New HttpClient()
             For i As Integer = 1 To 300
