@@ -36,7 +36,7 @@ Public Class BookingClientsContactsview
 
     Private Sub __RenderContent(ByVal __w As System.Web.UI.HtmlTextWriter, ByVal parameterContainer As System.Web.UI.Control)
         __w.Write(vbCrLf)
-        If AspNetMaker9_Travel_System_Centralized.ew_Empty(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).Export) Then
+        If AspNetMaker9_Travel_System_Centralized.ew_Empty(BookingClientsContacts.Export) Then
             Me.WriteUTF8ResourceString(__w, 1033, 621, True)
             __w.Write(vbCrLf & "BookingClientsContacts_view.ValidateRequired = true; // uses JavaScript validation" & vbCrLf)
             Me.WriteUTF8ResourceString(__w, 1654, 364, True)
@@ -45,11 +45,11 @@ Public Class BookingClientsContactsview
         __w.Write(Language.Phrase("View"))
         __w.Write("&nbsp;")
         __w.Write(Language.Phrase("TblTypeTABLE"))
-        __w.Write(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).TableCaption)
+        __w.Write(BookingClientsContacts.TableCaption)
         __w.Write(vbCrLf & "&nbsp;&nbsp;")
         BookingClientsContacts_view.ExportOptions.Render("body")
         __w.Write(vbCrLf & "</p>" & vbCrLf)
-        If AspNetMaker9_Travel_System_Centralized.ew_Empty(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).Export) Then
+        If AspNetMaker9_Travel_System_Centralized.ew_Empty(BookingClientsContacts.Export) Then
             __w.Write(vbCrLf & "<p class=""aspnetmaker"">" & vbCrLf & "<a href=""")
             __w.Write(BookingClientsContacts_view.ListUrl)
             __w.Write(""">")
@@ -83,7 +83,7 @@ Public Class BookingClientsContactsview
         __w.Write(vbCrLf & "<p />" & vbCrLf & "<table cellspacing=""0"" class=""ewGrid""><tr><td class=""ewGridContent"">" & vbCrLf & "<div class=""ewGridMiddlePanel"">" & vbCrLf & "<table cellspacing=""0"" class=""ewTable"">" & vbCrLf)
         If BookingClientsContacts.BookingClientID.Visible Then
             __w.Write(vbCrLf & vbTab & "<tr id=""r_BookingClientID""")
-            __w.Write(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+            __w.Write(BookingClientsContacts.RowAttributes)
             __w.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             __w.Write(BookingClientsContacts.BookingClientID.FldCaption)
             __w.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -96,7 +96,7 @@ Public Class BookingClientsContactsview
         End If
         If BookingClientsContacts.BookingID.Visible Then
             __w.Write(vbCrLf & vbTab & "<tr id=""r_BookingID""")
-            __w.Write(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+            __w.Write(BookingClientsContacts.RowAttributes)
             __w.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             __w.Write(BookingClientsContacts.BookingID.FldCaption)
             __w.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -109,7 +109,7 @@ Public Class BookingClientsContactsview
         End If
         If BookingClientsContacts.ApplicationID.Visible Then
             __w.Write(vbCrLf & vbTab & "<tr id=""r_ApplicationID""")
-            __w.Write(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+            __w.Write(BookingClientsContacts.RowAttributes)
             __w.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             __w.Write(BookingClientsContacts.ApplicationID.FldCaption)
             __w.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -122,7 +122,7 @@ Public Class BookingClientsContactsview
         End If
         If BookingClientsContacts.CompanyID.Visible Then
             __w.Write(vbCrLf & vbTab & "<tr id=""r_CompanyID""")
-            __w.Write(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+            __w.Write(BookingClientsContacts.RowAttributes)
             __w.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             __w.Write(BookingClientsContacts.CompanyID.FldCaption)
             __w.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -135,7 +135,7 @@ Public Class BookingClientsContactsview
         End If
         If BookingClientsContacts.ClientName.Visible Then
             __w.Write(vbCrLf & vbTab & "<tr id=""r_ClientName""")
-            __w.Write(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+            __w.Write(BookingClientsContacts.RowAttributes)
             __w.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             __w.Write(BookingClientsContacts.ClientName.FldCaption)
             __w.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -148,7 +148,7 @@ Public Class BookingClientsContactsview
         End If
         If BookingClientsContacts.ClientPhone.Visible Then
             __w.Write(vbCrLf & vbTab & "<tr id=""r_ClientPhone""")
-            __w.Write(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+            __w.Write(BookingClientsContacts.RowAttributes)
             __w.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             __w.Write(BookingClientsContacts.ClientPhone.FldCaption)
             __w.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -161,7 +161,7 @@ Public Class BookingClientsContactsview
         End If
         If BookingClientsContacts.CliendAddress.Visible Then
             __w.Write(vbCrLf & vbTab & "<tr id=""r_CliendAddress""")
-            __w.Write(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+            __w.Write(BookingClientsContacts.RowAttributes)
             __w.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             __w.Write(BookingClientsContacts.CliendAddress.FldCaption)
             __w.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -174,7 +174,7 @@ Public Class BookingClientsContactsview
         End If
         If BookingClientsContacts.CreateDate.Visible Then
             __w.Write(vbCrLf & vbTab & "<tr id=""r_CreateDate""")
-            __w.Write(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+            __w.Write(BookingClientsContacts.RowAttributes)
             __w.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             __w.Write(BookingClientsContacts.CreateDate.FldCaption)
             __w.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -187,7 +187,7 @@ Public Class BookingClientsContactsview
         End If
         If BookingClientsContacts.IsActive.Visible Then
             __w.Write(vbCrLf & vbTab & "<tr id=""r_IsActive""")
-            __w.Write(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+            __w.Write(BookingClientsContacts.RowAttributes)
             __w.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             __w.Write(BookingClientsContacts.IsActive.FldCaption)
             __w.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -206,7 +206,7 @@ Public Class BookingClientsContactsview
         End If
         __w.Write(vbCrLf & "</table>" & vbCrLf & "</div>" & vbCrLf & "</td></tr></table>" & vbCrLf & "<p />" & vbCrLf)
         BookingClientsContacts_view.ShowPageFooter()
-        If AspNetMaker9_Travel_System_Centralized.ew_Empty(CType(BookingClientsContacts, AspNetMaker9_Travel_System_Centralized.cTable).Export) Then
+        If AspNetMaker9_Travel_System_Centralized.ew_Empty(BookingClientsContacts.Export) Then
             __w.Write(vbCrLf & "<script language=""JavaScript"" type=""text/javascript"">" & vbCrLf & "<!--" & vbCrLf & "// Write your table-specific startup script here" & vbCrLf & "// document.write(""page loaded"");" & vbCrLf & "//-->" & vbCrLf & "</script>" & vbCrLf)
         End If
     End Sub
@@ -217,7 +217,7 @@ Public Class BookingClientsContactsview
         __ctrl.MasterPageFile = "masterpage.master"
         Me.InitializeCulture()
         Me.AddContentTemplate("Content", New System.Web.UI.CompiledTemplateBuilder(New System.Web.UI.BuildTemplateMethod(AddressOf Me.__BuildControlContent)))
-        Dim __parser As System.Web.UI.IParserAccessor = CType(__ctrl, System.Web.UI.IParserAccessor)
+        Dim __parser As System.Web.UI.IParserAccessor = __ctrl
         __parser.AddParsedSubObject(New System.Web.UI.LiteralControl(vbCrLf))
     End Sub
 
