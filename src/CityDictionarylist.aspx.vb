@@ -56,8 +56,6 @@ Namespace ASP
                 __w.Write(vbCrLf & "CityDictionary_list.ValidateRequired = true; // uses JavaScript validation" & vbCrLf)
                 Me.WriteUTF8ResourceString(__w, 3543, 1296, True)
             End If
-            If Not AspNetMaker9_Travel_System_Centralized.ew_Empty(CityDictionary.Export) AndAlso CityDictionary.Export = "print" Then
-            End If
             ' The recordset has to be loaded before the paging values below are computed from
             ' TotalRecs.
             CityDictionary_list.Recordset = CityDictionary_list.LoadRecordset()
@@ -482,8 +480,7 @@ Namespace ASP
                         ' values are loaded and rendered.
                         CityDictionary.ResetAttrs()
                         CityDictionary.CssClass = ""
-                        If CityDictionary.CurrentAction = "gridadd" Then
-                        Else
+                        If CityDictionary.CurrentAction <> "gridadd" Then
                             ' Values come from the current reader row. In grid add mode no values
                             ' are loaded.
                             CityDictionary_list.LoadRowValues(CityDictionary_list.Recordset)
@@ -746,8 +743,6 @@ Namespace ASP
             ' Closes the outer grid table opened before the upper panel. It is written in every
             ' mode.
             __w.Write(vbCrLf & "</td></tr></table>" & vbCrLf)
-            If CityDictionary.Export = "" AndAlso CityDictionary.CurrentAction = "" Then
-            End If
             ' The page footer is written in every mode, including export.
             CityDictionary_list.ShowPageFooter()
             ' The trailing script resource is only written for the on-screen view.
